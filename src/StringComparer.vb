@@ -1,0 +1,16 @@
+Imports System.Collections
+
+''' <summary>
+''' Compares two objects without regard to case, using CaseInsensitiveComparer with the current
+''' culture.
+''' </summary>
+Public Class StringComparer
+
+	Implements IComparer
+
+	Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+		Dim CIComparer As New CaseInsensitiveComparer()
+		Return CIComparer.Compare(x, y)
+	End Function
+
+End Class
