@@ -170,8 +170,9 @@ Public Class FormImage
 			exposureTime = exposureTime + String.Format("   F{0:#0.#}", imageInfo.Aperture)
 		End If
 		Dim exposureBias As String = imageInfo.ExposureCompensationToString()
+		' The compensation text brings its own leading separator.
 		If exposureBias.Length > 0 Then
-			exposureTime = exposureTime + "   " + exposureBias
+			exposureTime = exposureTime + exposureBias
 		End If
 		If imageInfo.ISOSpeed > 0 Then
 			exposureTime = exposureTime + String.Format("   ISO {0:#0}", imageInfo.ISOSpeed)
@@ -370,6 +371,12 @@ Public Class FormImage
 			' Process.Start on a file path opens it with the shell's associated application.
 			Process.Start(GetPath)
 		End If
+	End Sub
+
+	Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
+		MyBase.OnSizeChanged(e)
+		' A fitted picture takes a new zoom with the window, so the status bar follows it.
+		If ImagePanel1 IsNot Nothing Then RefreshInfo()
 	End Sub
 
 	Public Overrides Sub Refresh()

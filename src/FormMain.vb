@@ -1265,6 +1265,9 @@ Public Class FormMain
             Me.Text = Application.ProductName
 
             RefreshControlsEnable()
+            ' The first show may put children opened from the command line back to the bounds they
+            ' were created with, so the layout is applied again once the window is up.
+            TimerClosedHandler.Enabled = True
         Catch ex As System.Exception
         End Try
     End Sub
@@ -1319,6 +1322,8 @@ Public Class FormMain
 
         Dim value As Integer
 
+        ' The bounds are set here, so the start position must not move the window again.
+        StartPosition = FormStartPosition.Manual
         If FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable _
                 Or FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow Then
             value = Settings.GetIntSetting(False, "Preferences", "FormHeight", Me.Height)

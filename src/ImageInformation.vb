@@ -31,6 +31,63 @@ Public Class ImageInformation
         Clone = inf
     End Function
 
+    ''' <summary>
+    ''' Reads the size and the EXIF camera data of the image. A value that the image lacks, or that
+    ''' can't be read, goes back to its empty value (0, 0/0, no date). FileLength is left alone.
+    ''' </summary>
+    Public Sub CopyFromImage(ByVal image As Bitmap)
+        Me.Width = image.Width
+        Me.Height = image.Height
+        Me.ExposureTime = ReadRational(image, ExifId.ExposureTime)
+        Me.ExposureCompensation = ReadRational(image, ExifId.ExposureCompensation)
+        Dim fNumber As Rational = ReadRational(image, ExifId.FNumber)
+        If fNumber.Denominator > 0 Then
+            Me.Aperture = CSng(fNumber.Numerator / fNumber.Denominator)
+        Else
+            Me.Aperture = 0
+        End If
+        Dim focalLength As Rational = ReadRational(image, ExifId.FocalLength)
+        If focalLength.Denominator > 0 Then
+            Me.FocalLength = CInt(focalLength.Numerator / focalLength.Denominator)
+        Else
+            Me.FocalLength = 0
+        End If
+        Try
+            Me.ISOSpeed = BitConverter.ToUInt16(image.GetPropertyItem(ExifId.ISOSpeed).Value, 0)
+        Catch
+            Me.ISOSpeed = 0
+        End Try
+        Try
+            ' "yyyy:MM:dd HH:mm:ss" followed by a terminating null
+            Me.DateTime = Date.ParseExact(ArrayToString(image.GetPropertyItem(ExifId.DatePictureTaken).Value, 0, 19), _
+                "yyyy:MM:dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        Catch
+            Me.DateTime = Nothing
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A rational tag (two 32-bit integers) reduced by their common divisor, so 10/1250 gives
+    ''' 1/125 and -4/6 gives -2/3. A missing tag or a zero denominator gives 0/0.
+    ''' </summary>
+    Private Shared Function ReadRational(ByVal image As Bitmap, ByVal id As ExifId) As Rational
+        Dim result As New Rational
+        Try
+            Dim value As Byte() = image.GetPropertyItem(id).Value
+            result.Numerator = BitConverter.ToInt32(value, 0)
+            result.Denominator = BitConverter.ToInt32(value, 4)
+        Catch
+            Return New Rational
+        End Try
+        If result.Denominator <= 0 Then Return New Rational
+        Dim divisor As Integer = MinCommonDenominator(Math.Abs(result.Numerator), result.Denominator)
+        If divisor > 1 Then
+            result.Numerator \= divisor
+            result.Denominator \= divisor
+        End If
+        Return result
+    End Function
+
     Public Function ExposureTimeToString() As String
         If Me.ExposureTime.Numerator > 0 Then
             If Me.ExposureTime.Numerator < Me.ExposureTime.Denominator Then ' fraction

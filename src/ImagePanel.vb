@@ -267,6 +267,7 @@ Public Class ImagePanel
         Dim earlierVisHscr As Boolean = HScrollBar1.Visible
         Dim hScrolled As Boolean = False
         Dim vScrolled As Boolean = False
+        Dim hidden As Integer
 
         'Prepara gli ScrollBar
         If _image Is Nothing Then
@@ -286,16 +287,18 @@ Public Class ImagePanel
         If usedBorderWidth > 0 Then
             VScrollBar1.Visible = True
             VScrollBar1.Height = Me.Height - usedBorderHeight
+            VScrollBar1.Location = New Point(Me.Width - VScrollBar1.Width, 0)
             VScrollBar1.Minimum = 0
-            ' Maximum starts as the number of hidden pixels on this axis.
-            VScrollBar1.Maximum = GetScaledHeight() - (Me.Height - Math.Max(usedBorderHeight, _borderWidth) - _borderWidth)
+            ' The number of hidden pixels on this axis.
+            hidden = GetScaledHeight() - (Me.Height - Math.Max(usedBorderHeight, _borderWidth) - _borderWidth)
             ' Steps are capped at the hidden extent, so a 5 px overflow gives steps of 5.
-            VScrollBar1.SmallChange = Math.Min(10, VScrollBar1.Maximum)
-            VScrollBar1.LargeChange = Math.Min(100, VScrollBar1.Maximum)
+            VScrollBar1.SmallChange = Math.Min(10, hidden)
+            VScrollBar1.LargeChange = Math.Min(100, hidden)
             ' A WinForms scrollbar can only reach Maximum - LargeChange + 1, so LargeChange - 1 is
             ' added to make the top reachable value equal the hidden extent. Example: 230 hidden
-            ' px with LargeChange 100 gives Maximum 329 and a top value of 230.
-            VScrollBar1.Maximum += VScrollBar1.LargeChange - 1
+            ' px with LargeChange 100 gives Maximum 329 and a top value of 230. Maximum is set once:
+            ' Mono moves the value back within every maximum that it is given.
+            VScrollBar1.Maximum = hidden + Math.Min(100, hidden) - 1
         Else
             ' The bar is hidden before its Value is reset, so the ValueChanged handler ignores the
             ' reset; the scroll change is recorded here and raised below instead.
@@ -306,11 +309,12 @@ Public Class ImagePanel
         If usedBorderHeight > 0 Then
             HScrollBar1.Visible = True
             HScrollBar1.Width = Me.Width - usedBorderWidth
+            HScrollBar1.Location = New Point(0, Me.Height - HScrollBar1.Height)
             HScrollBar1.Minimum = 0
-            HScrollBar1.Maximum = GetScaledWidth() - (Me.Width - Math.Max(usedBorderWidth, _borderWidth) - _borderWidth)
-            HScrollBar1.SmallChange = Math.Min(10, HScrollBar1.Maximum)
-            HScrollBar1.LargeChange = Math.Min(100, HScrollBar1.Maximum)
-            HScrollBar1.Maximum += HScrollBar1.LargeChange - 1
+            hidden = GetScaledWidth() - (Me.Width - Math.Max(usedBorderWidth, _borderWidth) - _borderWidth)
+            HScrollBar1.SmallChange = Math.Min(10, hidden)
+            HScrollBar1.LargeChange = Math.Min(100, hidden)
+            HScrollBar1.Maximum = hidden + Math.Min(100, hidden) - 1
         Else
             If earlierVisHscr And HScrollBar1.Value > 0 Then hScrolled = True
             HScrollBar1.Visible = False
@@ -318,6 +322,7 @@ Public Class ImagePanel
         End If
         If usedBorderWidth > 0 And usedBorderHeight > 0 Then
             PanelAngle.Visible = True
+            PanelAngle.Location = New Point(Me.Width - PanelAngle.Width, Me.Height - PanelAngle.Height)
         Else
             PanelAngle.Visible = False
         End If

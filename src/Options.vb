@@ -122,9 +122,7 @@ Public Class Options
 			CopyToInitialFolderType = DEFAULT_COPY_TO_INITIAL_FOLDER_TYPE
 		End If
 		CopyToInitialFolder = Settings.GetStrSetting(False, SECTION_OPTIONS, "CopyToInitialFolder", "")
-        ' Registry value names ignore case, so this reads the value that Save writes as
-        ' "MoveToInitialFolderType".
-        MoveToInitialFolderType = Settings.GetStrSetting(False, SECTION_OPTIONS, "moveToInitialFolderType", DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE)
+        MoveToInitialFolderType = Settings.GetStrSetting(False, SECTION_OPTIONS, "MoveToInitialFolderType", DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE)
         If Not MultImage.InitialFolderType.IsValidId(MoveToInitialFolderType) Then
             MoveToInitialFolderType = DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE
         End If
