@@ -40,18 +40,8 @@ Public Class ImageInformation
         Me.Height = image.Height
         Me.ExposureTime = ReadRational(image, ExifId.ExposureTime)
         Me.ExposureCompensation = ReadRational(image, ExifId.ExposureCompensation)
-        Dim fNumber As Rational = ReadRational(image, ExifId.FNumber)
-        If fNumber.Denominator > 0 Then
-            Me.Aperture = CSng(fNumber.Numerator / fNumber.Denominator)
-        Else
-            Me.Aperture = 0
-        End If
-        Dim focalLength As Rational = ReadRational(image, ExifId.FocalLength)
-        If focalLength.Denominator > 0 Then
-            Me.FocalLength = CInt(focalLength.Numerator / focalLength.Denominator)
-        Else
-            Me.FocalLength = 0
-        End If
+        Me.Aperture = CSng(ReadNumber(image, ExifId.FNumber))
+        Me.FocalLength = CInt(ReadNumber(image, ExifId.FocalLength))
         Try
             Me.ISOSpeed = BitConverter.ToUInt16(image.GetPropertyItem(ExifId.ISOSpeed).Value, 0)
         Catch
@@ -86,6 +76,15 @@ Public Class ImageInformation
             result.Denominator \= divisor
         End If
         Return result
+    End Function
+
+    ''' <summary>
+    ''' A rational tag as a number, 0 when it is missing.
+    ''' </summary>
+    Private Shared Function ReadNumber(ByVal image As Bitmap, ByVal id As ExifId) As Double
+        Dim value As Rational = ReadRational(image, id)
+        If value.Denominator > 0 Then Return value.Numerator / value.Denominator
+        Return 0
     End Function
 
     Public Function ExposureTimeToString() As String

@@ -46,16 +46,16 @@ Public Class UI
     ''' Wait wins over Hand; with no open request the windows get their normal cursor back.
     ''' </summary>
     Private Shared Sub ApplyCursorStyle()
-        Dim style As Cursor = Cursors.Default
+        Dim shown As Cursor = Cursors.Default
         If cursorRequests(CursorStyle.Wait) > 0 Then
-            style = Cursors.WaitCursor
+            shown = Cursors.WaitCursor
         ElseIf cursorRequests(CursorStyle.Hand) > 0 Then
-            style = Cursors.Hand
+            shown = Cursors.Hand
         End If
         For Each frm As Form In Application.OpenForms
-            frm.Cursor = style
+            frm.Cursor = shown
         Next
-        Cursor.Current = style
+        Cursor.Current = shown
     End Sub
 
 End Class

@@ -26,6 +26,7 @@ Public Module Isolated
         info.RedirectStandardOutput = True
         info.RedirectStandardError = True
         info.EnvironmentVariables("HOME") = home
+        info.EnvironmentVariables("TMPDIR") = home
         Try
             Using child As Process = Process.Start(info)
                 Dim output = child.StandardOutput.ReadToEndAsync()

@@ -9,35 +9,34 @@ Public Class OptionsTests
                 Options.MoveToInitialFolderType, Options.MoveToInitialFolder}
     End Function
 
+    ''' <summary>
+    ''' Sets every option, in the order of Current.
+    ''' </summary>
+    Private Shared Sub Apply(ByVal values As Object())
+        Options.ZoomStep = CInt(values(0))
+        Options.FullPath = CBool(values(1))
+        Options.Interpolation = CType(values(2), Options.InterpolationMode)
+        Options.OnDelete = CType(values(3), Options.DeletionAction)
+        Options.StartTile = CType(values(4), Options.TileMode)
+        Options.InitialFolderType = CStr(values(5))
+        Options.InitialFolder = CStr(values(6))
+        Options.CopyToInitialFolderType = CStr(values(7))
+        Options.CopyToInitialFolder = CStr(values(8))
+        Options.MoveToInitialFolderType = CStr(values(9))
+        Options.MoveToInitialFolder = CStr(values(10))
+    End Sub
+
     <Fact>
     Public Sub SavedOptionsAreReadBackAtTheNextStart()
         If Isolated.Forward(Me) Then Return
-        Options.ZoomStep = 25
-        Options.FullPath = True
-        Options.Interpolation = Options.InterpolationMode.HighFidelity
-        Options.OnDelete = Options.DeletionAction.Delete
-        Options.StartTile = Options.TileMode.Horizontal
-        Options.InitialFolderType = InitialFolderType.ALWAYS_ID
-        Options.InitialFolder = "/pictures"
-        Options.CopyToInitialFolderType = InitialFolderType.LAST_USED_ID
-        Options.CopyToInitialFolder = "/copies"
-        Options.MoveToInitialFolderType = InitialFolderType.ALWAYS_ID
-        Options.MoveToInitialFolder = "/moves"
+        Dim chosen As Object() = {25, True, Options.InterpolationMode.HighFidelity, Options.DeletionAction.Delete, Options.TileMode.Horizontal,
+                                  "Always", "/pictures", "LastUsed", "/copies", "Always", "/moves"}
+        Apply(chosen)
         Options.Save()
-        Dim saved As Object() = Current()
-        Options.ZoomStep = 10
-        Options.FullPath = False
-        Options.Interpolation = Options.InterpolationMode.None
-        Options.OnDelete = Options.DeletionAction.MoveToRecycleBin
-        Options.StartTile = Options.TileMode.None
-        Options.InitialFolderType = InitialFolderType.START_WITH_ID
-        Options.InitialFolder = ""
-        Options.CopyToInitialFolderType = InitialFolderType.START_WITH_ID
-        Options.CopyToInitialFolder = ""
-        Options.MoveToInitialFolderType = InitialFolderType.START_WITH_ID
-        Options.MoveToInitialFolder = ""
+        Apply({10, False, Options.InterpolationMode.None, Options.DeletionAction.MoveToRecycleBin, Options.TileMode.None,
+               "StartWith", "", "StartWith", "", "StartWith", ""})
         Options.Load()
-        Assert.Equal(saved, Current())
+        Assert.Equal(chosen, Current())
     End Sub
 
     <Fact>
