@@ -70,6 +70,12 @@ Public Class StartTests
         Clipboard.SetText("ABCD-EFGH-JKLM-NPQ")
         input.ButtonPaste.PerformClick()
         Assert.Equal({"ABCD", "EFGH", "JKLM", "NPQ"}, {input.TextBoxLicenceKey1.Text, input.TextBoxLicenceKey2.Text, input.TextBoxLicenceKey3.Text, input.TextBoxLicenceKey4.Text})
+        ' each full box passed the focus on; Backspace in an empty box goes back
+        Assert.Same(input.TextBoxLicenceKey4, input.ActiveControl)
+        input.TextBoxLicenceKey4.Text = ""
+        Raise(input.TextBoxLicenceKey4, "OnKeyDown", New KeyEventArgs(Keys.Back))
+        Assert.Same(input.TextBoxLicenceKey3, input.ActiveControl)
+        input.TextBoxLicenceKey4.Text = "NPQ"
         Assert.Equal({"Insufficient licence key length."}, Dialogs.Answer(Sub() input.ButtonOK.PerformClick()))
         Assert.Equal(DialogResult.None, input.DialogResult)
     End Sub
