@@ -5,6 +5,12 @@ Public Class FormOptions
 
     Public Sub New()
         InitializeComponent()
+        ' The dialog has a fixed size, so the right anchors matter only while it scales, and Mono
+        ' applies those of the hidden page once more after scaling: the folder boxes grew past
+        ' the page and pushed their "..." buttons out of sight.
+        For Each pageControl As Control In TabPageFile.Controls
+            pageControl.Anchor = AnchorStyles.Top Or AnchorStyles.Left
+        Next
     End Sub
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)

@@ -629,6 +629,14 @@ Public Class ImagePanel
         OnKeyDown(e)
     End Sub
 
+    ''' <summary>
+    ''' The arrows scroll the picture, so they are not used to move the focus on.
+    ''' </summary>
+    Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+        If keyData = Keys.Left Or keyData = Keys.Right Or keyData = Keys.Up Or keyData = Keys.Down Then Return True
+        Return MyBase.IsInputKey(keyData)
+    End Function
+
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         ' Skips keys that another handler has already consumed.
         If e.Handled Then Exit Sub

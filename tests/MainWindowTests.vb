@@ -103,8 +103,14 @@ Public Class MainWindowTests
         Assert.Equal(New Rectangle(panel.Width - panel.VScrollBar1.Width, 0, panel.VScrollBar1.Width, panel.Height - panel.HScrollBar1.Height), panel.VScrollBar1.Bounds)
         Assert.Equal(New Rectangle(0, panel.Height - panel.HScrollBar1.Height, panel.Width - panel.VScrollBar1.Width, panel.HScrollBar1.Height), panel.HScrollBar1.Bounds)
         Assert.Equal(New Point(panel.VScrollBar1.Left, panel.HScrollBar1.Top), panel.PanelAngle.Location)
-        Raise(window, "OnKeyDown", New KeyEventArgs(Keys.Right))
-        Raise(window, "OnKeyDown", New KeyEventArgs(Keys.Down))
+        ' the arrows go the way of a key press: the focused control's key routing, then its window procedure
+        For Each arrow As Keys In {Keys.Right, Keys.Down}
+            Dim press As Message = Message.Create(window.ActiveControl.Handle, &H100, New IntPtr(arrow), IntPtr.Zero)
+            If Not window.ActiveControl.PreProcessMessage(press) Then
+                window.ActiveControl.GetType().GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(window.ActiveControl, {press})
+            End If
+        Next
+        Settle()
         Assert.Equal(New Point(10, 10), panel.GetScrollPosition)
         ' dragging moves the picture with the hand cursor, then the normal cursor comes back
         Raise(panel, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))

@@ -85,10 +85,13 @@ Public Class OptionsTests
         Dim main As TestMain = ShowMain()
         Dim file As String = WriteImage(NewFolder(), "a.png")
         main.Drop(file)
-        Dim copyBoxEnabled As Boolean = True
+        Dim copyBoxEnabled As Boolean = True, buttonsOutside As New List(Of String)
         Dialogs.Answer(Sub() main.MenuItemOptions.PerformClick(),
             Sub(box)
                 Dim dialog As FormOptions = CType(box, FormOptions)
+                For Each button As Button In {dialog.ButtonSelectInitialFolder, dialog.ButtonSelectCopyToInitialFolder, dialog.ButtonSelectMoveToInitialFolder}
+                    If Not dialog.TabPageFile.ClientRectangle.Contains(button.Bounds) Then buttonsOutside.Add(button.Name & " " & button.Bounds.ToString())
+                Next
                 dialog.CheckBoxFullPath.Checked = True
                 dialog.RadioButtonStartTileNone.Checked = True
                 dialog.ComboBoxMoveToInitialFolderType.SelectedValue = InitialFolderType.ALWAYS_ID
@@ -96,6 +99,8 @@ Public Class OptionsTests
                 copyBoxEnabled = dialog.TextBoxCopyToInitialFolder.Enabled
                 dialog.ButtonOK.PerformClick()
             End Sub)
+        ' the folder buttons stand inside their page
+        Assert.Empty(buttonsOutside)
         Assert.False(copyBoxEnabled)
         Assert.Equal(file, main.Active.Text)
         ' read back as at the next start
