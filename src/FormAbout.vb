@@ -11,6 +11,7 @@ Public Class FormAbout
     End Sub
 
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
         Try
             ' Set text of links
             LinkLabelQuateTec.Text = Obfuscation.Deobfuscate("z{c,kznmeyc`qict0}qu")

@@ -296,7 +296,7 @@ Public Class FormImage
 
 		ImagePanel1.SetManualScale(ImagePanel1.GetScale * Scale)
 
-		If Scale <> oldScale Then
+		If ImagePanel1.GetScale <> oldScale Then
 			RefreshInfo()
 		End If
 	End Sub

@@ -301,12 +301,11 @@ Public Class FormMain
             ' Lets the new window and layout settle before drawing resumes.
             Application.DoEvents()
 
-            ' Refresh draw...
-            ResumeChildrenDraw()
-
             ' Refresh controls enable...
             RefreshControlsEnable()
         Finally
+            ' Refresh draw...
+            ResumeChildrenDraw()
             UI.ReleaseCursorStyle(UI.CursorStyle.Wait)
         End Try
     End Sub
@@ -1446,7 +1445,7 @@ Public Class FormMain
     ''' </summary>
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         Try
-            If e.Handled Then Exit Sub
+            If e.Handled Then Exit Try
 
             If e.KeyCode = Keys.O And e.Control Then
                 OpenFile()

@@ -165,7 +165,7 @@ Public Class FormOptions
         Try
             ' The value 3 gives Yes/No/Cancel buttons. Only Yes goes on, so No and Cancel both
             ' leave every field as it was.
-            If MsgBox("Restore options to default values?", 3 + 16 + 32, Application.ProductName) <> MsgBoxResult.Yes Then Return
+            If MsgBox("Restore options to default values?", 3 + 32, Application.ProductName) <> MsgBoxResult.Yes Then Return
             ' This only refills the controls. Nothing is stored until OK passes validation and
             ' saves.
             TextBoxZoomStep.Text = 10

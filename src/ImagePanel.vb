@@ -50,9 +50,9 @@ Public Class ImagePanel
         Dim pp As New PrintDialog
         Dim pup As New PageSetupDialog
         pup.Document = pd
-        pup.ShowDialog()
+        If pup.ShowDialog() <> DialogResult.OK Then Exit Sub
         pp.Document = pup.Document
-        pp.ShowDialog()
+        If pp.ShowDialog() <> DialogResult.OK Then Exit Sub
         AddHandler pd.PrintPage, New Printing.PrintPageEventHandler(AddressOf pd_PrintPage)
         pp.Document.Print()
         pp.Dispose()
@@ -78,7 +78,10 @@ Public Class ImagePanel
 
         Dim g As Graphics = Graphics.FromImage(newBitmap)
 
-        g.DrawString("Hello, world! Hello, world! Hello, world! Hello, world! Hello, world! Hello, world! Hello, world!", New Font("Arial", 8), New SolidBrush(Color.LightGreen), 10, 10)
+        Using textFont As New Font("Arial", 8), textBrush As New SolidBrush(Color.LightGreen)
+            g.DrawString("Hello, world! Hello, world! Hello, world! Hello, world! Hello, world! Hello, world! Hello, world!", textFont, textBrush, 10, 10)
+        End Using
+        g.Dispose()
 
         Dim ICI As Imaging.ImageCodecInfo = Nothing
         Dim ImgCodec As Imaging.ImageCodecInfo() = Imaging.ImageCodecInfo.GetImageEncoders
@@ -92,6 +95,7 @@ Public Class ImagePanel
         Dim e As Imaging.EncoderParameters = New Imaging.EncoderParameters(1)
         e.Param(0) = encoderParameter
         newBitmap.Save("c:\prova.jpg", ICI, e)
+        newBitmap.Dispose()
     End Sub
 
     ''' <summary>
@@ -558,7 +562,7 @@ Public Class ImagePanel
             End If
         ElseIf direction = scrollDirection.Right Then
             If HScrollBar1.Visible Then
-                Dim MaxCorr As Integer = HScrollBar1.Maximum - HScrollBar1.SmallChange + 1
+                Dim MaxCorr As Integer = HScrollBar1.Maximum - HScrollBar1.LargeChange + 1
                 If HScrollBar1.Value <= (MaxCorr - HScrollBar1.SmallChange) Then
                     HScrollBar1.Value += HScrollBar1.SmallChange
                 ElseIf HScrollBar1.Value < MaxCorr Then
@@ -567,7 +571,7 @@ Public Class ImagePanel
             End If
         ElseIf direction = scrollDirection.Down Then
             If VScrollBar1.Visible Then
-                Dim MaxCorr As Integer = VScrollBar1.Maximum - VScrollBar1.SmallChange + 1
+                Dim MaxCorr As Integer = VScrollBar1.Maximum - VScrollBar1.LargeChange + 1
                 If VScrollBar1.Value <= (MaxCorr - VScrollBar1.SmallChange) Then
                     VScrollBar1.Value += VScrollBar1.SmallChange
                 ElseIf VScrollBar1.Value < MaxCorr Then
@@ -581,7 +585,7 @@ Public Class ImagePanel
         If _image Is Nothing Then Exit Sub
         If deltaX > 0 Then
             If HScrollBar1.Visible Then
-                Dim MaxCorr As Integer = HScrollBar1.Maximum - deltaX + 1
+                Dim MaxCorr As Integer = HScrollBar1.Maximum - HScrollBar1.LargeChange + 1
                 If HScrollBar1.Value <= (MaxCorr - deltaX) Then
                     HScrollBar1.Value += deltaX
                 ElseIf HScrollBar1.Value < MaxCorr Then
@@ -599,7 +603,7 @@ Public Class ImagePanel
         End If
         If deltaY > 0 Then
             If VScrollBar1.Visible Then
-                Dim MaxCorr As Integer = VScrollBar1.Maximum - deltaY + 1
+                Dim MaxCorr As Integer = VScrollBar1.Maximum - VScrollBar1.LargeChange + 1
                 If VScrollBar1.Value <= (MaxCorr - deltaY) Then
                     VScrollBar1.Value += deltaY
                 ElseIf VScrollBar1.Value < MaxCorr Then

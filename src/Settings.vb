@@ -24,6 +24,8 @@ Public Class Settings
 		Catch ex As Exception
 			result = defaultValue
 			Return result
+		Finally
+			If rk IsNot Nothing Then rk.Close()
 		End Try
 		Return i
 	End Function
@@ -42,6 +44,8 @@ Public Class Settings
 		Catch ex As Exception
 			result = defaultValue
 			Return result
+		Finally
+			If rk IsNot Nothing Then rk.Close()
 		End Try
 		Return s
 	End Function
@@ -58,6 +62,7 @@ Public Class Settings
 		End If
 		rk.SetValue(key, value)
 		rk.Flush()
+		rk.Close()
 	End Function
 
 	''' <summary>
@@ -72,6 +77,7 @@ Public Class Settings
 		End If
 		rk.DeleteValue(key)
 		rk.Flush()
+		rk.Close()
 	End Function
 
 	Public Shared Function SetStrSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As String)
@@ -83,6 +89,7 @@ Public Class Settings
 		End If
 		rk.SetValue(key, value)
 		rk.Flush()
+		rk.Close()
 	End Function
 
     ''' <summary>
@@ -91,7 +98,7 @@ Public Class Settings
     Public Shared Function GetBoolSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, Optional ByVal defaultValue As Boolean = False) As Boolean
         Dim s As String
         Try
-            s = GetIntSetting(AllUsers, section, key, 0)
+            s = GetIntSetting(AllUsers, section, key, -1)
             If s = 0 Then
                 Return False
             ElseIf s = 1 Then

@@ -44,7 +44,7 @@ Module SystemAPI
 
         ' The message includes the system text when one is found, otherwise only the error number.
         If ret <> 0 Then
-            Dim we As Integer = Marshal.GetLastWin32Error()
+            Dim we As Integer = ret
             If we <> 0 Then
                 Dim MessageString As String = GetWin32ErrorMessage(we)
                 If MessageString.Length > 0 Then
@@ -65,7 +65,7 @@ Module SystemAPI
         Const MAX_MSG_LEN As Integer = 2048
         Dim MessageString As New StringBuilder(MAX_MSG_LEN)
         FormatMessage(FormatMessageFlag.FORMAT_MESSAGE_FROM_SYSTEM Or FormatMessageFlag.FORMAT_MESSAGE_IGNORE_INSERTS, _
-            Nothing, Marshal.GetLastWin32Error(), Nothing, MessageString, MAX_MSG_LEN, Nothing)
+            Nothing, Win32Error, Nothing, MessageString, MAX_MSG_LEN, Nothing)
         Return MessageString.ToString
     End Function
 

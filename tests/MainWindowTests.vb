@@ -58,8 +58,11 @@ Public Class MainWindowTests
         Assert.Equal("100.0%", main.Active.StatusBarPanelZoom.Text)
         main.Press(Keys.Add)
         Assert.Equal(1.1F, panel.GetScale, 4)
+        ' the zoom text follows even when the scale equals the step's factor
+        main.Press(Keys.Add)
+        Assert.Equal("121.0%", main.Active.StatusBarPanelZoom.Text)
         main.Press(Keys.Subtract)
-        Assert.Equal(0.99F, panel.GetScale, 4)
+        Assert.Equal(1.089F, panel.GetScale, 4)
         main.MenuItemZoom800.PerformClick()
         Assert.Equal(8.0F, panel.GetScale)
         main.MenuItemZoom1_12.PerformClick()
@@ -119,6 +122,17 @@ Public Class MainWindowTests
         Raise(panel, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 80, 95, 0))
         Assert.Equal(New Point(30, 15), panel.GetScrollPosition)
         Assert.Equal(Cursors.Default, window.Cursor)
+        ' arrows and a drag in 1 px steps stop where the picture ends
+        For i As Integer = 0 To Math.Max(panel.HScrollBar1.Maximum, panel.VScrollBar1.Maximum)
+            panel.Scroll(ImagePanel.scrollDirection.Right)
+            panel.Scroll(ImagePanel.scrollDirection.Down)
+        Next
+        Assert.Equal(panel.GetScrollRange, panel.GetScrollPosition)
+        panel.SetScrollRatio(New PointF(0, 0))
+        For i As Integer = 0 To Math.Max(panel.HScrollBar1.Maximum, panel.VScrollBar1.Maximum)
+            panel.Scroll(1, 1)
+        Next
+        Assert.Equal(panel.GetScrollRange, panel.GetScrollPosition)
         panel.HScrollBar1.Value = 0
         Settle()
         Assert.Equal(0, panel.GetScrollPosition.X)

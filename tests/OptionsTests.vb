@@ -53,6 +53,8 @@ Public Class OptionsTests
         Assert.Equal({10, Options.InterpolationMode.None, Options.TileMode.None, Options.DeletionAction.MoveToRecycleBin},
                      {Options.ZoomStep, CObj(Options.Interpolation), CObj(Options.StartTile), CObj(Options.OnDelete)})
         Assert.Equal({"StartWith", "StartWith", "StartWith"}, {Options.InitialFolderType, Options.CopyToInitialFolderType, Options.MoveToInitialFolderType})
+        ' a yes/no value that isn't stored yet gives the caller's default
+        Assert.Equal({True, False}, {Settings.GetBoolSetting(False, Options.SECTION_OPTIONS, "NotStored", True), Settings.GetBoolSetting(False, Options.SECTION_OPTIONS, "NotStored", False)})
         ' names are known whatever their case
         Settings.SetIntSetting(False, Options.SECTION_OPTIONS, "ZoomStep", 0)
         Settings.SetStrSetting(False, Options.SECTION_OPTIONS, "Interpolation", "highquality")
