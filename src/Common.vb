@@ -12,7 +12,7 @@ Module Common
     End Function
 
     '''<summary>Computes the greatest common divisor of two integers</summary>
-    Public Function MinCommonDenominator(a As Int32, b As Int32) As Int32
+    Public Function GreatestCommonDivisor(a As Int32, b As Int32) As Int32
         Dim d As Int32 = a
         Dim e As Int32 = b
         ' Euclid's remainder loop. For 12 and 18: e becomes 6, then d becomes 0, so the result is

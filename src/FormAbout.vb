@@ -265,7 +265,7 @@ Public Class FormAbout
         End Try
     End Sub
 
-    Private Sub ButtonProductLicence_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLicenceAgreement.Click
+    Private Sub ButtonLicenceAgreement_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLicenceAgreement.Click
         Try
             Help.ShowHelp(Me, Help.HelpTopic.LicenceAgreement)
         Catch ex As Exception

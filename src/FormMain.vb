@@ -78,7 +78,7 @@ Public Class FormMain
     ''' The Copy effect is offered only when at least one dropped entry is an existing file. Folders
     ''' don't count, so a drop holding only folders is refused.
     ''' </summary>
-    Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
+    Private Sub FormMain_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
         Dim filename As String
         Dim stringArray As String()
         Try
@@ -101,7 +101,7 @@ Public Class FormMain
     ''' The confirmation threshold counts every dropped entry, including folders that are skipped
     ''' afterwards. Activate brings the main window forward after each file.
     ''' </summary>
-    Private Sub Form1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
+    Private Sub FormMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
         Dim filename As String
         Dim stringArray As String()
         Dim toOpen As Boolean
@@ -342,8 +342,8 @@ Public Class FormMain
         Dim child As FormImage
         Dim idx As Integer
         Dim fileArray As String()
-        Dim currentPos As String
-        Dim fieldSet As Boolean
+        Dim currentPos As Integer
+        Dim done As Boolean
 
         child = ActiveMdiChild
         If child Is Nothing Then Exit Sub
@@ -355,9 +355,8 @@ Public Class FormMain
             fileArray = System.IO.Directory.GetFiles(child.GetDirectory)
             Array.Sort(fileArray, New StringComparer)
 
-            ' currentPos holds the index as text; the arithmetic and comparisons below convert it
-            ' back to a number. A path not found in the listing gives -1.
-            currentPos = CType(Array.IndexOf(fileArray, child.GetPath), String)
+            ' A path not found in the listing gives -1.
+            currentPos = Array.IndexOf(fileArray, child.GetPath)
             ' Example: five files, active at index 2. Next tries 3, then 4 if 3 failed, and
             ' reaching 5 shows the message. First starts at 0 and walks up; Last starts at 4 and
             ' walks down.
@@ -371,32 +370,32 @@ Public Class FormMain
                 idx = fileArray.Length - 1
             End If
 
-            fieldSet = False
-            While Not fieldSet
+            done = False
+            While Not done
                 ' Previous and Next report the end of the folder instead of wrapping round.
                 If direction = Navigation.Previous And idx < 0 Then
                     UI.ShowInfo(Me, "No more readable image files in the directory.")
-                    fieldSet = True
+                    done = True
                 ElseIf direction = Navigation.Next And idx >= fileArray.Length Then
                     UI.ShowInfo(Me, "No more readable image files in the directory.")
-                    fieldSet = True
+                    done = True
                 ElseIf direction = Navigation.First And idx = currentPos Then
-                    fieldSet = True
+                    done = True
                 ElseIf direction = Navigation.Last And idx = currentPos Then
-                    fieldSet = True
+                    done = True
                 Else
                     Try
                         child.SetImage(fileArray(idx))
-                        fieldSet = True
+                        done = True
                     Catch formatEx As FormatException ' try next/previous file
                     End Try
 
                     ' Only a successful load refits, so skipped files cause no zoom changes.
-                    If fieldSet Then
+                    If done Then
                         ZoomFit()
                     End If
                 End If
-                If Not fieldSet Then
+                If Not done Then
                     If direction = Navigation.First Then
                         idx = idx + 1
                     ElseIf direction = Navigation.Previous Then
@@ -529,7 +528,7 @@ Public Class FormMain
 
 #Region " Copy & move "
 
-    Private Sub MenuItemCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCopyTo.Click
+    Private Sub MenuItemCopyTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCopyTo.Click
         Try
             CopyTo()
         Catch ex As System.Exception
@@ -763,7 +762,7 @@ Public Class FormMain
             - Me.ToolBar1.Height + 4
     End Function
 
-    Private Sub MenuItemWindowsHorizontally_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTileHorizontal.Click
+    Private Sub MenuItemTileHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTileHorizontal.Click
         Try
             ToggleTileHorizontal()
         Catch ex As System.Exception
@@ -771,7 +770,7 @@ Public Class FormMain
         End Try
     End Sub
 
-    Private Sub MenuItemWindowsVertically_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTileVertical.Click
+    Private Sub MenuItemTileVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTileVertical.Click
         Try
             ToggleTileVertical()
         Catch ex As System.Exception
@@ -779,7 +778,7 @@ Public Class FormMain
         End Try
     End Sub
 
-    Private Sub MenuItemWindowsCascade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCascade.Click
+    Private Sub MenuItemCascade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemCascade.Click
         Try
             ' Both tile flags are cleared so later ArrangeWindows calls don't undo the cascade.
             MenuItemTileHorizontal.Checked = False
@@ -1119,7 +1118,7 @@ Public Class FormMain
         End Try
     End Sub
 
-    Private Sub MenuItemDuplicateActiveWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemDuplicateActive.Click
+    Private Sub MenuItemDuplicateActive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemDuplicateActive.Click
         Try
             DuplicateActive()
         Catch ex As System.Exception

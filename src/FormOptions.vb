@@ -210,7 +210,7 @@ Public Class FormOptions
 
     End Sub
 
-    Private Sub ButtonSelectInitialDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectInitialFolder.Click
+    Private Sub ButtonSelectInitialFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectInitialFolder.Click
 
         Try
             ' The three browse buttons share one dialog. If the text is not an existing folder,
@@ -224,7 +224,7 @@ Public Class FormOptions
 
     End Sub
 
-    Private Sub ButtonSelectCustomInitialMoveToFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectMoveToInitialFolder.Click
+    Private Sub ButtonSelectMoveToInitialFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectMoveToInitialFolder.Click
 
         Try
             FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.Desktop
@@ -236,7 +236,7 @@ Public Class FormOptions
 
     End Sub
 
-    Private Sub ButtonSelectSpecifiedCopyToInitialFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectCopyToInitialFolder.Click
+    Private Sub ButtonSelectCopyToInitialFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectCopyToInitialFolder.Click
 
         Try
             FolderBrowserDialog1.RootFolder = Environment.SpecialFolder.Desktop
@@ -252,7 +252,7 @@ Public Class FormOptions
     ''' The folder box and its button are disabled while LastUsed or no item is selected. This check
     ''' on Id is case-sensitive, unlike the checks made on save.
     ''' </summary>
-    Private Sub ComboBoxInitialFolder_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxInitialFolderType.SelectedIndexChanged
+    Private Sub ComboBoxInitialFolderType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxInitialFolderType.SelectedIndexChanged
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxInitialFolderType.SelectedItem Is InitialFolderType Then
@@ -265,7 +265,7 @@ Public Class FormOptions
 
     End Sub
 
-    Private Sub ComboBoxCopyToInitialFolder_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxCopyToInitialFolderType.SelectedIndexChanged
+    Private Sub ComboBoxCopyToInitialFolderType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxCopyToInitialFolderType.SelectedIndexChanged
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxCopyToInitialFolderType.SelectedItem Is InitialFolderType Then
@@ -278,7 +278,7 @@ Public Class FormOptions
 
     End Sub
 
-    Private Sub ComboBoxMoveToInitialFolder_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMoveToInitialFolderType.SelectedIndexChanged
+    Private Sub ComboBoxMoveToInitialFolderType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMoveToInitialFolderType.SelectedIndexChanged
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxMoveToInitialFolderType.SelectedItem Is InitialFolderType Then

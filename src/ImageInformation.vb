@@ -70,7 +70,7 @@ Public Class ImageInformation
             Return New Rational
         End Try
         If result.Denominator <= 0 Then Return New Rational
-        Dim divisor As Integer = MinCommonDenominator(Math.Abs(result.Numerator), result.Denominator)
+        Dim divisor As Integer = GreatestCommonDivisor(Math.Abs(result.Numerator), result.Denominator)
         If divisor > 1 Then
             result.Numerator \= divisor
             result.Denominator \= divisor
