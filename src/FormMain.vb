@@ -173,7 +173,7 @@ Public Class FormMain
         Dim folder As String
 
         Try
-            If String.Compare(Options.InitialFolderType, "StartWith".ToUpper(), True) = 0 Then
+            If String.Compare(Options.InitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
                 If Common.IsNullOrEmpty([Global].lastUsedFolderInSession) Then
                     If Common.IsNullOrEmpty(Options.InitialFolder) Then
                         OpenFileDialog1.InitialDirectory = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop)
@@ -183,7 +183,7 @@ Public Class FormMain
                 Else
                     OpenFileDialog1.InitialDirectory = [Global].lastUsedFolderInSession
                 End If
-            ElseIf String.Compare(Options.InitialFolderType, "Always".ToUpper(), True) = 0 Then
+            ElseIf String.Compare(Options.InitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                 If Not Common.IsNullOrEmpty(Options.InitialFolder) Then
                     OpenFileDialog1.InitialDirectory = Options.InitialFolder
                 Else
@@ -205,10 +205,10 @@ Public Class FormMain
         If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The folder of the first selected file is the one remembered.
             folder = System.IO.Path.GetDirectoryName(OpenFileDialog1.FileNames(0))
-            If String.Compare(Options.InitialFolderType, "LastUsed", True) = 0 Then
+            If String.Compare(Options.InitialFolderType, InitialFolderType.LAST_USED_ID, True) = 0 Then
                 Preferences.LastUsedFolder = folder
                 [Global].lastUsedFolderInSession = folder
-            ElseIf String.Compare(Options.InitialFolderType, "StartWith", True) = 0 Then
+            ElseIf String.Compare(Options.InitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
                 [Global].lastUsedFolderInSession = folder
             End If
 
@@ -576,14 +576,13 @@ Public Class FormMain
         FolderBrowserDialog1.RootFolder = System.Environment.SpecialFolder.Desktop
         FolderBrowserDialog1.Description = "Select the destinaton folder:"
         Try
-            ' The comparison ignores case, so ToUpper on the literal changes nothing.
-            If String.Compare(Options.CopyToInitialFolderType, "LastUsed".ToUpper(), True) = 0 Then
+            If String.Compare(Options.CopyToInitialFolderType, InitialFolderType.LAST_USED_ID, True) = 0 Then
                 If Common.IsNullOrEmpty(Preferences.LastUsedCopyToFolder) Then
                     FolderBrowserDialog1.SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop)
                 Else
                     FolderBrowserDialog1.SelectedPath = Preferences.LastUsedCopyToFolder
                 End If
-            ElseIf String.Compare(Options.CopyToInitialFolderType, "StartWith", True) = 0 Then
+            ElseIf String.Compare(Options.CopyToInitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
                 If Common.IsNullOrEmpty([Global].lastUsedCopyToFolderInSession) Then
                     If Not Common.IsNullOrEmpty(Options.CopyToInitialFolder) Then
                         FolderBrowserDialog1.SelectedPath = Options.CopyToInitialFolder
@@ -593,7 +592,7 @@ Public Class FormMain
                 Else
                     FolderBrowserDialog1.SelectedPath = [Global].lastUsedCopyToFolderInSession
                 End If
-            ElseIf String.Compare(Options.CopyToInitialFolderType, "Always", True) = 0 Then
+            ElseIf String.Compare(Options.CopyToInitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                 If Not Common.IsNullOrEmpty(Options.CopyToInitialFolder) Then
                     FolderBrowserDialog1.SelectedPath = Options.CopyToInitialFolder
                 Else
@@ -610,10 +609,10 @@ Public Class FormMain
         If result <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         destFolder = FolderBrowserDialog1.SelectedPath
-        If String.Compare(Options.CopyToInitialFolderType, "LastUsed", True) = 0 Then
+        If String.Compare(Options.CopyToInitialFolderType, InitialFolderType.LAST_USED_ID, True) = 0 Then
             Preferences.LastUsedCopyToFolder = destFolder
             [Global].lastUsedCopyToFolderInSession = destFolder
-        ElseIf String.Compare(Options.CopyToInitialFolderType, "StartWith", True) = 0 Then
+        ElseIf String.Compare(Options.CopyToInitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
             [Global].lastUsedCopyToFolderInSession = destFolder
         End If
 
@@ -650,13 +649,13 @@ Public Class FormMain
         FolderBrowserDialog1.RootFolder = System.Environment.SpecialFolder.Desktop
         FolderBrowserDialog1.Description = "Select the destinaton folder:"
         Try
-            If String.Compare(Options.MoveToInitialFolderType, "LastUsed".ToUpper(), True) = 0 Then
+            If String.Compare(Options.MoveToInitialFolderType, InitialFolderType.LAST_USED_ID, True) = 0 Then
                 If Common.IsNullOrEmpty(Preferences.LastUsedMoveToFolder) Then
                     FolderBrowserDialog1.SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop)
                 Else
                     FolderBrowserDialog1.SelectedPath = Preferences.LastUsedMoveToFolder
                 End If
-            ElseIf String.Compare(Options.MoveToInitialFolderType, "StartWith", True) = 0 Then
+            ElseIf String.Compare(Options.MoveToInitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
                 If Common.IsNullOrEmpty([Global].lastUsedMoveToFolderInSession) Then
                     If Not Common.IsNullOrEmpty(Options.MoveToInitialFolder) Then
                         FolderBrowserDialog1.SelectedPath = Options.MoveToInitialFolder
@@ -666,7 +665,7 @@ Public Class FormMain
                 Else
                     FolderBrowserDialog1.SelectedPath = [Global].lastUsedMoveToFolderInSession
                 End If
-            ElseIf String.Compare(Options.MoveToInitialFolderType, "Always", True) = 0 Then
+            ElseIf String.Compare(Options.MoveToInitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                 If Not Common.IsNullOrEmpty(Options.MoveToInitialFolder) Then
                     FolderBrowserDialog1.SelectedPath = Options.MoveToInitialFolder
                 Else
@@ -685,10 +684,10 @@ Public Class FormMain
         destFolder = FolderBrowserDialog1.SelectedPath
         ' LastUsed stores the folder across sessions and for this session, StartWith only for the
         ' session, and Always stores nothing.
-        If String.Compare(Options.MoveToInitialFolderType, "LastUsed", True) = 0 Then
+        If String.Compare(Options.MoveToInitialFolderType, InitialFolderType.LAST_USED_ID, True) = 0 Then
             Preferences.LastUsedMoveToFolder = destFolder
             [Global].lastUsedMoveToFolderInSession = destFolder
-        ElseIf String.Compare(Options.MoveToInitialFolderType, "StartWith", True) = 0 Then
+        ElseIf String.Compare(Options.MoveToInitialFolderType, InitialFolderType.START_WITH_ID, True) = 0 Then
             [Global].lastUsedMoveToFolderInSession = destFolder
         End If
 
@@ -1324,7 +1323,7 @@ Public Class FormMain
         StartPosition = FormStartPosition.Manual
         If FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable _
                 Or FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow Then
-            value = Settings.GetIntSetting(False, "Preferences", "FormHeight", Me.Height)
+            value = Settings.GetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_HEIGHT, Me.Height)
             If value > 0 Then
                 If value > Screen.PrimaryScreen.WorkingArea.Height Then
                     Me.Height = Screen.PrimaryScreen.WorkingArea.Height
@@ -1332,7 +1331,7 @@ Public Class FormMain
                     Me.Height = value
                 End If
             End If
-            value = Settings.GetIntSetting(False, "Preferences", "FormWidth", Me.Width)
+            value = Settings.GetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_WIDTH, Me.Width)
             If value > 0 Then
                 If value > Screen.PrimaryScreen.WorkingArea.Width Then
                     Me.Width = Screen.PrimaryScreen.WorkingArea.Width
@@ -1344,7 +1343,7 @@ Public Class FormMain
 
         ' Example: working height 1040, window height 600, saved top 700. Since 700 + 600 > 1040,
         ' the top becomes 440. A negative saved value puts the window at the working area's top.
-        value = Settings.GetIntSetting(False, "Preferences", "FormTop", CInt((Screen.PrimaryScreen.WorkingArea.Height - Me.Height) / 2))
+        value = Settings.GetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_TOP, CInt((Screen.PrimaryScreen.WorkingArea.Height - Me.Height) / 2))
         If value >= 0 Then
             If value + Me.Height > Screen.PrimaryScreen.WorkingArea.Height Then
                 If Screen.PrimaryScreen.WorkingArea.Height >= Me.Height Then
@@ -1359,7 +1358,7 @@ Public Class FormMain
             Me.Top = Screen.PrimaryScreen.WorkingArea.Top
         End If
 
-        value = Settings.GetIntSetting(False, "Preferences", "FormLeft", CInt((Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2))
+        value = Settings.GetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_LEFT, CInt((Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2))
         If value >= 0 Then
             If value + Me.Width > Screen.PrimaryScreen.WorkingArea.Width Then
                 If Screen.PrimaryScreen.WorkingArea.Width >= Me.Width Then
@@ -1374,9 +1373,9 @@ Public Class FormMain
             Me.Left = Screen.PrimaryScreen.WorkingArea.Left
         End If
 
-        Dim state As String = Settings.GetStrSetting(False, "Preferences", "FormState", "Normal")
+        Dim state As String = Settings.GetStrSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_STATE, Preferences.VALUE_FORM_STATE_NORMAL)
         ' The maximized state is restored only when no child is active.
-        If state.ToUpper() = "Maximized".ToUpper() And ActiveMdiChild Is Nothing Then
+        If state.ToUpper() = Preferences.VALUE_FORM_STATE_MAXIMIZED.ToUpper() And ActiveMdiChild Is Nothing Then
             WindowState = FormWindowState.Maximized
         Else
             WindowState = FormWindowState.Normal
@@ -1391,19 +1390,19 @@ Public Class FormMain
         If Me.DesignMode Then Exit Sub
 
         If WindowState = FormWindowState.Normal Then
-            Settings.SetIntSetting(False, "Preferences", "FormTop", Me.Top)
-            Settings.SetIntSetting(False, "Preferences", "FormLeft", Me.Left)
+            Settings.SetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_TOP, Me.Top)
+            Settings.SetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_LEFT, Me.Left)
             If FormBorderStyle = System.Windows.Forms.FormBorderStyle.Sizable _
                     Or FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow Then
-                Settings.SetIntSetting(False, "Preferences", "FormWidth", Me.Width)
-                Settings.SetIntSetting(False, "Preferences", "FormHeight", Me.Height)
+                Settings.SetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_WIDTH, Me.Width)
+                Settings.SetIntSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_HEIGHT, Me.Height)
             End If
         End If
 
         If WindowState = FormWindowState.Maximized Then
-            Settings.SetStrSetting(False, "Preferences", "FormState", "Maximized")
+            Settings.SetStrSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_STATE, Preferences.VALUE_FORM_STATE_MAXIMIZED)
         Else
-            Settings.SetStrSetting(False, "Preferences", "FormState", "Normal")
+            Settings.SetStrSetting(False, Preferences.SECTION_PREFERENCES, Preferences.NAME_FORM_STATE, Preferences.VALUE_FORM_STATE_NORMAL)
         End If
     End Sub
 

@@ -99,24 +99,24 @@ Public Class FormOptions
                 ' The persisted last-used folder is cleared for any type other than LastUsed, so a
                 ' stale folder is not picked up if LastUsed is chosen again later. The match
                 ' ignores case.
-                If String.Compare(Options.InitialFolderType, "LastUsed", True) <> 0 Then
+                If String.Compare(Options.InitialFolderType, InitialFolderType.LAST_USED_ID, True) <> 0 Then
                     Preferences.LastUsedFolder = ""
                 End If
                 ' Only Always also clears the folder remembered for this session. StartWith keeps
                 ' the session value.
-                If String.Compare(Options.InitialFolderType, "Always", True) = 0 Then
+                If String.Compare(Options.InitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                     lastUsedFolderInSession = ""
                 End If
-                If String.Compare(Options.CopyToInitialFolderType, "LastUsed", True) <> 0 Then
+                If String.Compare(Options.CopyToInitialFolderType, InitialFolderType.LAST_USED_ID, True) <> 0 Then
                     Preferences.LastUsedCopyToFolder = ""
                 End If
-                If String.Compare(Options.CopyToInitialFolderType, "Always", True) = 0 Then
+                If String.Compare(Options.CopyToInitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                     lastUsedCopyToFolderInSession = ""
                 End If
-                If String.Compare(Options.MoveToInitialFolderType, "LastUsed", True) <> 0 Then
+                If String.Compare(Options.MoveToInitialFolderType, InitialFolderType.LAST_USED_ID, True) <> 0 Then
                     Preferences.LastUsedMoveToFolder = ""
                 End If
-                If String.Compare(Options.MoveToInitialFolderType, "Always", True) = 0 Then
+                If String.Compare(Options.MoveToInitialFolderType, InitialFolderType.ALWAYS_ID, True) = 0 Then
                     lastUsedMoveToFolderInSession = ""
                 End If
                 ' This saves after all fields and the cleared folders are set, so one save writes
@@ -150,7 +150,7 @@ Public Class FormOptions
             ' The text is known to hold only digits here. An empty box still reaches this
             ' conversion, which throws, so empty input ends in the warning too.
             i = TextBoxZoomStep.Text
-            If i < 1 Or i > 99 Then Throw New Exception
+            If i < Options.MIN_ZOOM_STEP Or i > Options.MAX_ZOOM_STEP Then Throw New Exception
             Return True
         Catch exc As Exception
             UI.ShowWarning(Me, "Zoom step should be an integer value in the range 1-99.")
@@ -163,22 +163,20 @@ Public Class FormOptions
     Private Sub ButtonDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDefault.Click
 
         Try
-            ' The value 3 gives Yes/No/Cancel buttons. Only Yes goes on, so No and Cancel both
-            ' leave every field as it was.
-            If MsgBox("Restore options to default values?", 3 + 32, Application.ProductName) <> MsgBoxResult.Yes Then Return
+            ' Only Yes goes on, so No and Cancel both leave every field as it was.
+            If MsgBox("Restore options to default values?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, Application.ProductName) <> MsgBoxResult.Yes Then Return
             ' This only refills the controls. Nothing is stored until OK passes validation and
             ' saves.
-            TextBoxZoomStep.Text = 10
+            TextBoxZoomStep.Text = Options.DEFAULT_ZOOM_STEP
             CheckBoxFullPath.Checked = False
             CheckBoxRecycleBin.Checked = True
-            CheckBoxFullPath.Checked = False
             RadioButtonInterpolationNone.Checked = True
             RadioButtonStartTileVertical.Checked = True
-            ComboBoxInitialFolderType.SelectedValue = "StartWith"
+            ComboBoxInitialFolderType.SelectedValue = Options.DEFAULT_INITIAL_FOLDER_TYPE
             TextBoxInitialFolder.Text = ""
-            ComboBoxCopyToInitialFolderType.SelectedValue = "StartWith"
+            ComboBoxCopyToInitialFolderType.SelectedValue = Options.DEFAULT_COPY_TO_INITIAL_FOLDER_TYPE
             TextBoxCopyToInitialFolder.Text = ""
-            ComboBoxMoveToInitialFolderType.SelectedValue = "StartWith"
+            ComboBoxMoveToInitialFolderType.SelectedValue = Options.DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE
             TextBoxMoveToInitialFolder.Text = ""
         Catch exc As Exception
             UI.ShowException(Me, exc)
@@ -256,7 +254,7 @@ Public Class FormOptions
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxInitialFolderType.SelectedItem Is InitialFolderType Then
-            If (CType(ComboBoxInitialFolderType.SelectedItem, InitialFolderType).Id <> "LastUsed") Then
+            If (CType(ComboBoxInitialFolderType.SelectedItem, InitialFolderType).Id <> InitialFolderType.LAST_USED_ID) Then
                 enabled = True
             End If
         End If
@@ -269,7 +267,7 @@ Public Class FormOptions
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxCopyToInitialFolderType.SelectedItem Is InitialFolderType Then
-            If (CType(ComboBoxCopyToInitialFolderType.SelectedItem, InitialFolderType).Id <> "LastUsed") Then
+            If (CType(ComboBoxCopyToInitialFolderType.SelectedItem, InitialFolderType).Id <> InitialFolderType.LAST_USED_ID) Then
                 enabled = True
             End If
         End If
@@ -282,7 +280,7 @@ Public Class FormOptions
 
         Dim enabled As Boolean = False
         If TypeOf ComboBoxMoveToInitialFolderType.SelectedItem Is InitialFolderType Then
-            If (CType(ComboBoxMoveToInitialFolderType.SelectedItem, InitialFolderType).Id <> "LastUsed") Then
+            If (CType(ComboBoxMoveToInitialFolderType.SelectedItem, InitialFolderType).Id <> InitialFolderType.LAST_USED_ID) Then
                 enabled = True
             End If
         End If

@@ -34,9 +34,9 @@ Public Class Options
 	Public Const DEFAULT_INTERPOLATION As InterpolationMode = InterpolationMode.None
 	Public Const DEFAULT_DELETION_ACTION As DeletionAction = DeletionAction.MoveToRecycleBin
 	Public Const DEFAULT_START_TILE As TileMode = TileMode.Vertical
-    Public Const DEFAULT_INITIAL_FOLDER_TYPE As String = "StartWith"
-	Public Const DEFAULT_COPY_TO_INITIAL_FOLDER_TYPE As String = "StartWith"
-    Public Const DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE As String = "StartWith"
+    Public Const DEFAULT_INITIAL_FOLDER_TYPE As String = MultImage.InitialFolderType.START_WITH_ID
+	Public Const DEFAULT_COPY_TO_INITIAL_FOLDER_TYPE As String = MultImage.InitialFolderType.START_WITH_ID
+    Public Const DEFAULT_MOVE_TO_INITIAL_FOLDER_TYPE As String = MultImage.InitialFolderType.START_WITH_ID
 
     ''' <summary>
     ''' Inclusive range for ZoomStep; the setter replaces anything outside it with
