@@ -1,7 +1,7 @@
 Module Common
     '''<summary>Converts a byte array into a string</summary>
     Public Function ArrayToString(array As Byte(), start As Int32, length As Int32) As String
-        Dim chararray() As Char = CType(System.Array.CreateInstance(GetType(Char), length), Char())
+        Dim chararray(length - 1) As Char
         For i As Int32 = start To start + length - 1
             ' Each byte becomes one character through Chr, so values above 127 depend on the
             ' system code page. start + length must stay within the array, and a length of 0 gives

@@ -494,8 +494,8 @@ Public Class ImagePanel
         ' raises ScrollPositionChanged through ValueChanged.
         scrollPos.X = scrollRange.X * Math.Min(Math.Max(ratio.X, 0), 1)
         scrollPos.Y = scrollRange.Y * Math.Min(Math.Max(ratio.Y, 0), 1)
-        If scrollPos.X <> HScrollBar1.Value Then HScrollBar1.Value = scrollRange.X * Math.Min(Math.Max(ratio.X, 0), 1)
-        If scrollPos.Y <> VScrollBar1.Value Then VScrollBar1.Value = scrollRange.Y * Math.Min(Math.Max(ratio.Y, 0), 1)
+        If scrollPos.X <> HScrollBar1.Value Then HScrollBar1.Value = scrollPos.X
+        If scrollPos.Y <> VScrollBar1.Value Then VScrollBar1.Value = scrollPos.Y
     End Sub
 
     Public Sub SetScrollVRatio(ByVal ratio As Single)
@@ -541,7 +541,7 @@ Public Class ImagePanel
         End If
     End Sub
 
-    Public Sub Scroll(ByVal direction As scrollDirection)
+    Public Shadows Sub Scroll(ByVal direction As scrollDirection)
         If _image Is Nothing Then Exit Sub
         If direction = scrollDirection.Left Then
             If HScrollBar1.Visible Then
@@ -581,7 +581,7 @@ Public Class ImagePanel
         End If
     End Sub
 
-    Public Sub Scroll(ByVal deltaX As Integer, ByVal deltaY As Integer)
+    Public Shadows Sub Scroll(ByVal deltaX As Integer, ByVal deltaY As Integer)
         If _image Is Nothing Then Exit Sub
         If deltaX > 0 Then
             If HScrollBar1.Visible Then

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' Shared holder for the viewing options, kept in the current user's "Options" registry section.
 ''' Fields start at the DEFAULT_ constants and are replaced by Load on first use of the class.

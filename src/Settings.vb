@@ -9,7 +9,6 @@ Public Class Settings
 	Private Const USER_KEY_BASE As String = "Software\Drararen\MultImage\"
 
 	Public Shared Function GetIntSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, Optional ByVal defaultValue As Integer = 0) As Integer
-		Dim result As Integer
 		Dim i As Integer
 		Dim rk As RegistryKey
 		If AllUsers Then
@@ -22,8 +21,7 @@ Public Class Settings
 		Try
 			i = CInt(rk.GetValue(key, defaultValue))
 		Catch ex As Exception
-			result = defaultValue
-			Return result
+			Return defaultValue
 		Finally
 			If rk IsNot Nothing Then rk.Close()
 		End Try
@@ -31,7 +29,6 @@ Public Class Settings
 	End Function
 
 	Public Shared Function GetStrSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, Optional ByVal defaultValue As String = "") As String
-		Dim result As String
 		Dim s As String
 		Dim rk As RegistryKey
 		If AllUsers Then
@@ -42,8 +39,7 @@ Public Class Settings
 		Try
 			s = CStr(rk.GetValue(key, defaultValue))
 		Catch ex As Exception
-			result = defaultValue
-			Return result
+			Return defaultValue
 		Finally
 			If rk IsNot Nothing Then rk.Close()
 		End Try
@@ -53,7 +49,7 @@ Public Class Settings
 	''' <summary>
 	''' Creates the section if needed and flushes the key, so the value is on disk before returning.
 	''' </summary>
-	Public Shared Function SetIntSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As Integer)
+	Public Shared Sub SetIntSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As Integer)
 		Dim rk As RegistryKey
 		If AllUsers Then
 			rk = Registry.LocalMachine.CreateSubKey(USER_KEY_BASE & section)
@@ -63,12 +59,12 @@ Public Class Settings
 		rk.SetValue(key, value)
 		rk.Flush()
 		rk.Close()
-	End Function
+	End Sub
 
 	''' <summary>
 	''' RegistryKey.DeleteValue throws when the value does not exist.
 	''' </summary>
-	Public Shared Function DeleteSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String)
+	Public Shared Sub DeleteSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String)
 		Dim rk As RegistryKey
 		If AllUsers Then
 			rk = Registry.LocalMachine.CreateSubKey(USER_KEY_BASE & section)
@@ -78,9 +74,9 @@ Public Class Settings
 		rk.DeleteValue(key)
 		rk.Flush()
 		rk.Close()
-	End Function
+	End Sub
 
-	Public Shared Function SetStrSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As String)
+	Public Shared Sub SetStrSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As String)
 		Dim rk As RegistryKey
 		If AllUsers Then
 			rk = Registry.LocalMachine.CreateSubKey(USER_KEY_BASE & section)
@@ -90,18 +86,18 @@ Public Class Settings
 		rk.SetValue(key, value)
 		rk.Flush()
 		rk.Close()
-	End Function
+	End Sub
 
     ''' <summary>
     ''' Only a stored 0 or 1 is recognised; any other number returns defaultValue.
     ''' </summary>
     Public Shared Function GetBoolSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, Optional ByVal defaultValue As Boolean = False) As Boolean
-        Dim s As String
+        Dim i As Integer
         Try
-            s = GetIntSetting(AllUsers, section, key, -1)
-            If s = 0 Then
+            i = GetIntSetting(AllUsers, section, key, -1)
+            If i = 0 Then
                 Return False
-            ElseIf s = 1 Then
+            ElseIf i = 1 Then
                 Return True
             Else
                 Return defaultValue
@@ -111,12 +107,12 @@ Public Class Settings
         End Try
 	End Function
 
-	Public Shared Function SetBoolSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As Boolean)
-		If value = True Then
+	Public Shared Sub SetBoolSetting(ByVal AllUsers As Boolean, ByVal section As String, ByVal key As String, ByVal value As Boolean)
+		If value Then
 			SetIntSetting(AllUsers, section, key, 1)
 		Else
 			SetIntSetting(AllUsers, section, key, 0)
 		End If
-	End Function
+	End Sub
 
 End Class

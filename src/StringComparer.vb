@@ -9,8 +9,7 @@ Public Class StringComparer
 	Implements IComparer
 
 	Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-		Dim CIComparer As New CaseInsensitiveComparer()
-		Return CIComparer.Compare(x, y)
+		Return New CaseInsensitiveComparer().Compare(x, y)
 	End Function
 
 End Class
