@@ -1,5 +1,5 @@
 ''' <summary>
-''' The jobs of the main window, driven through its own handlers.
+''' What the main window does, driven through its own handlers.
 ''' </summary>
 Public Class MainWindowTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The rules that the jobs rest on.
+''' The rules that the main window's commands rest on.
 ''' </summary>
 Public Class RulesTests
 
