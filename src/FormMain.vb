@@ -134,7 +134,7 @@ Public Class FormMain
     ''' Cancel both decline.
     ''' </summary>
     Private Function ConfirmOpening(ByVal imagesNumber As Integer) As Boolean
-        If MsgBox(CType(imagesNumber, String) & " files will be opened." & ControlChars.Cr & ControlChars.Cr & "Are you sure to open them?", _
+        If MsgBox(imagesNumber & " files will be opened." & ControlChars.Cr & ControlChars.Cr & "Are you sure to open them?", _
                     CType(MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel + MsgBoxStyle.SystemModal, MsgBoxStyle), _
                     Application.ProductName) <> MsgBoxResult.Yes Then
 
