@@ -61,7 +61,7 @@ Public Class FormOptions
 
     End Sub
 
-#Region " Private wi.. "
+#Region " Handlers "
 
     Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
 
